@@ -123,21 +123,14 @@ Public Class frmMain
     ''' </summary>
     Public Sub GLOBAL_Codefactor_AutoResize_DGV(ByRef myDGV As DataGridView)
         'Storleksanpassar kolumnerna efter högsta talet av antingen headervärdet eller det längsta värdet i den kolumnen
-        Dim myHeaderLength As Integer = 0
-        Dim myCellLength As Integer = 0
-
         myDGV.DefaultCellStyle.Padding = New Padding(0, 0, 3, 0) 'Lite extra marginal
 
         If myDGV.Columns.Count > 0 Then
             For myColumnIndex As Integer = 0 To myDGV.Columns.Count - 1
                 If myDGV.Columns(myColumnIndex).Visible Then
-                    myHeaderLength = myDGV.Columns(myColumnIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.ColumnHeader, True)
-                    myCellLength = myDGV.Columns(myColumnIndex).GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCellsExceptHeader, True)
-                    If myHeaderLength > myCellLength Then
-                        myDGV.Columns(myColumnIndex).Width = myHeaderLength
-                    Else
-                        myDGV.Columns(myColumnIndex).Width = myCellLength
-                    End If
+                    ' AllCells measures the header and every cell. Mono's GetPreferredWidth gives
+                    ' only the minimum width, which left every column 5 pixels wide.
+                    myDGV.AutoResizeColumn(myColumnIndex, DataGridViewAutoSizeColumnMode.AllCells)
                 End If
             Next
         End If
@@ -907,7 +900,8 @@ Public Class frmMain
         If (Asc(e.KeyChar) = 13 Or Asc(e.KeyChar) = 13 Or Asc(e.KeyChar) = 13) And myTestCounter > 0 And tbxAnswer.ReadOnly = False Then
 
             'Tar den sista icke-tomma raden och gör texten till Propercase
-            For Each Line As String In tbxAnswer.Text.Split(vbCr)
+            ' Split at LF: Mono's TextBox ends lines with LF alone, Windows' with CR LF.
+            For Each Line As String In tbxAnswer.Text.Split(vbLf)
                 Line = Replace(Replace(Line, vbCr, ""), vbLf, "")
                 If Trim(Line) <> "" Then
                     myText = CultureInfo.CurrentCulture.TextInfo.ToTitleCase(Trim(Line).ToLower)

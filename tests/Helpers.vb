@@ -49,6 +49,20 @@ Public Module Helpers
         Return myXml & "</table:table>"
     End Function
 
+    ''' <summary>A sheet with tagged, untagged and ragged columns and a row whose first cell is empty.</summary>
+    Public ReadOnly Animals As String = Sheet("Animals", {"*Question", "*Answer", "Comment", "* answer 2"}, {"Dog", "Hund", "pet", "Vovve"}, {"Cat", "Katt"}, {Nothing, "Orphan"}, {"Horse", "Hest"}, {"Cow", "Ko"})
+
+    ''' <summary>A sheet whose header marks it reversable.</summary>
+    Public ReadOnly Colours As String = Sheet("Colours", {"*Question", "*Answer", "(Reversable)"}, {"Red", "Rod"}, {"Blue", "Bla"}, {"Green", "Gron"})
+
+    ''' <summary>Starts the program on a new words.ods of the given sheets, the last file used.</summary>
+    Public Function ShowMainOn(ByVal ParamArray mySheets As String()) As frmMain
+        Dim myPath As String = Path.Combine(NewWorkFolder(), "words.ods")
+        WriteOds(myPath, String.Concat(mySheets))
+        Global.Cysalin.My.Settings.FilePath = myPath
+        Return ShowMain()
+    End Function
+
     ''' <summary>Creates and shows the main window as the program does, and lets it finish starting.</summary>
     Public Function ShowMain() As frmMain
         Dim myForm As New frmMain
@@ -58,9 +72,47 @@ Public Module Helpers
     End Function
 
     ''' <summary>
+    ''' Sets the options and clicks "Start new test": with a name the test goes to the statistics,
+    ''' without one it does not.
+    ''' </summary>
+    Public Sub StartTest(ByVal myForm As frmMain, ByVal myCount As String, Optional ByVal myRandom As Boolean = False, Optional ByVal myName As String = Nothing)
+        myForm.tbxNumberOfQuestions.Text = myCount
+        myForm.cbxChooseWordsRandomly.Checked = myRandom
+        myForm.cbxAddTestToStatistics.Checked = myName IsNot Nothing
+        myForm.tbxYourName.Text = myName
+        myForm.btnStartNewTest.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Types each answer and presses Enter, as a user does: the key handler sees the text first,
+    ''' then the box takes the line break, a bare LF under Mono.
+    ''' </summary>
+    Public Sub Answer(ByVal myForm As frmMain, ByVal ParamArray myAnswers As String())
+        For Each myText As String In myAnswers
+            myForm.tbxAnswer.AppendText(myText)
+            GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(myForm.tbxAnswer, {New KeyPressEventArgs(ChrW(13))})
+            If Not myForm.tbxAnswer.ReadOnly Then myForm.tbxAnswer.AppendText(Environment.NewLine)
+        Next
+    End Sub
+
+    ''' <summary>A cell of the test result grid, such as "Question" or "WrongAnswer1", by row.</summary>
+    Public Function Result(ByVal myForm As frmMain, ByVal myRow As Integer, ByVal myColumn As String) As String
+        Return CStr(CType(myForm.dgvTestResult.Rows(myRow).DataBoundItem, DataRowView)(myColumn))
+    End Function
+
+    ''' <summary>Answers the open-file dialog with the file, as a user types its path and clicks Open.</summary>
+    Public Function OpenFile(ByVal myPath As String) As Action(Of Form)
+        Return Sub(myDialog)
+                   Dim myControls As IEnumerable(Of Control) = myDialog.Controls.Cast(Of Control)
+                   myControls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = myPath
+                   myControls.OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>
     ''' While it lives, notes the text of each modal form that opens (a message box's message or
-    ''' a dialog's title) and hands the form to the answer, which must close it; by default it is
-    ''' closed as with the Cancel or close button.
+    ''' a dialog's title) and closes it as with the close button; a dialog that is not a message
+    ''' box goes to the answer instead, when one is given, which must close it.
     ''' </summary>
     Public Class ModalWatcher
         Implements IDisposable
@@ -83,7 +135,7 @@ Public Module Helpers
                     'Mono's message box keeps its message in this field
                     Dim myField As FieldInfo = myForm.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                     Texts.Add(If(myField Is Nothing, myForm.Text, CStr(myField.GetValue(myForm))))
-                    myAnswer(myForm)
+                    If myField Is Nothing Then myAnswer(myForm) Else myForm.Close()
                 End If
             Next
         End Sub

@@ -705,7 +705,7 @@ Public Class frmMain
                     CheckForDBnull_And_if_there_is_an_answer(myItemQ, myItemA, currentSOURCErowIndex)
                 Else
                     'Går fram rad för rad i ämnestabellen
-                    If (myTestCounter > 1 Or i > 0) And myTestNumberOfQuestions - 1 > currentSOURCErowIndex Then currentSOURCErowIndex += 1
+                    If (myTestCounter > 1 Or i > 0) And dtQuestion.Rows.Count - 1 > currentSOURCErowIndex Then currentSOURCErowIndex += 1
 
                     CheckForDBnull_And_if_there_is_an_answer(myItemQ, myItemA, currentSOURCErowIndex)
                 End If

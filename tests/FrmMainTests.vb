@@ -95,7 +95,7 @@ Public Class FrmMainTests
 
     <Fact>
     Public Sub StartTest_AsksNQuestionsInOrderOrAtRandom_AndRefusesTooManyOrNoName()
-        Using myForm As frmMain = ShowMainOn(Colours), myWatcher As New ModalWatcher
+        Using myForm As frmMain = ShowMainOn(Colours, Sheet("Sky", {"*Question", "*Answer"}, {"Sun", "Sol"}, {"Moon"}, {"Star", "Stjerne"}, {"Sky", "Himmel"})), myWatcher As New ModalWatcher
             'Text that is no number gives 10 questions, more than the three rows
             StartTest(myForm, "abc")
             StartTest(myForm, "2", myName:="")
@@ -115,6 +115,12 @@ Public Class FrmMainTests
                 Answer(myForm, Result(myForm, i, "HiddenCorrectAnswers"))
             Next
             Assert.Equal({"Blue", "Green", "Red"}, Enumerable.Range(0, 3).Select(Function(i) Result(myForm, i, "Question")).OrderBy(Function(q) q))
+
+            'In order, a row without an answer is passed over, also on a sheet longer than the test
+            myForm.ddlTests.SelectedIndex = 1
+            StartTest(myForm, "3")
+            Answer(myForm, "sol", "stjerne", "himmel")
+            Assert.Equal("Test completed", Trim(myForm.lblTestProgress.Text))
         End Using
     End Sub
 

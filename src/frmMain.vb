@@ -635,22 +635,22 @@ Public Class frmMain
     End Sub
 
     Private Sub btnNextQuestion_Click(sender As Object, e As EventArgs) Handles btnNextQuestion.Click
-        ' Takes the Index from the grid row at the current position and uses Index - 1 as the
-        ' dtTestResult row. Any wrong-answer slot still empty becomes "[ SKIPPED ]" and counts in
-        ' its WA total; for example, skipping after one wrong answer adds to WA2 and WA3.
-        If dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer1") = "" Then
-            dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer1") = "[ SKIPPED ]"
+        ' The current question is dtTestResult row myTestCounter - 1, whatever order the grid is
+        ' sorted in. Any wrong-answer slot still empty becomes "[ SKIPPED ]" and counts in its WA
+        ' total; for example, skipping after one wrong answer adds to WA2 and WA3.
+        If dtTestResult.Rows(myTestCounter - 1)("WrongAnswer1") = "" Then
+            dtTestResult.Rows(myTestCounter - 1)("WrongAnswer1") = "[ SKIPPED ]"
             myScoreWA1 += 1
         End If
-        If dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer2") = "" Then
-            dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer2") = "[ SKIPPED ]"
+        If dtTestResult.Rows(myTestCounter - 1)("WrongAnswer2") = "" Then
+            dtTestResult.Rows(myTestCounter - 1)("WrongAnswer2") = "[ SKIPPED ]"
             myScoreWA2 += 1
         End If
-        If dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer3") = "" Then
-            dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer3") = "[ SKIPPED ]"
+        If dtTestResult.Rows(myTestCounter - 1)("WrongAnswer3") = "" Then
+            dtTestResult.Rows(myTestCounter - 1)("WrongAnswer3") = "[ SKIPPED ]"
             myScoreWA3 += 1
         End If
-        dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("CorrectAnswers") = "" & dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("HiddenCorrectAnswers")
+        dtTestResult.Rows(myTestCounter - 1)("CorrectAnswers") = "" & dtTestResult.Rows(myTestCounter - 1)("HiddenCorrectAnswers")
         ' A skipped question is counted here, not in myScoreTotallyWrong.
         mySkippedQuestion += 1
         KollaOmTestetÄrKlart()
@@ -854,10 +854,10 @@ Public Class frmMain
         If dgvTestResult.Rows.Count > 0 Then
             For myDataRowIndex As Integer = 0 To dgvTestResult.Rows.Count - 1
                 'Ändrar bakgrundsfärg på Question efter hur frågan besvarades
-                If dtTestResult.Rows(myDataRowIndex)("Answer") <> "" And dtTestResult.Rows(myDataRowIndex)("WrongAnswer1") = "" And dtTestResult.Rows(myDataRowIndex)("WrongAnswer2") = "" And dtTestResult.Rows(myDataRowIndex)("WrongAnswer3") = "" Then
+                If dgvTestResult.Rows(myDataRowIndex).DataBoundItem("Answer") <> "" And dgvTestResult.Rows(myDataRowIndex).DataBoundItem("WrongAnswer1") = "" And dgvTestResult.Rows(myDataRowIndex).DataBoundItem("WrongAnswer2") = "" And dgvTestResult.Rows(myDataRowIndex).DataBoundItem("WrongAnswer3") = "" Then
                     dgvTestResult.Rows(myDataRowIndex).Cells("Question").Style.BackColor = Color.LightGreen
                 Else
-                    If dtTestResult.Rows(myDataRowIndex)("WrongAnswer1") = "" And dtTestResult.Rows(myDataRowIndex)("WrongAnswer2") = "" And dtTestResult.Rows(myDataRowIndex)("WrongAnswer3") = "" Then
+                    If dgvTestResult.Rows(myDataRowIndex).DataBoundItem("WrongAnswer1") = "" And dgvTestResult.Rows(myDataRowIndex).DataBoundItem("WrongAnswer2") = "" And dgvTestResult.Rows(myDataRowIndex).DataBoundItem("WrongAnswer3") = "" Then
                         'Återställer bakgrundsfärgen
                         dgvTestResult.Rows(myDataRowIndex).Cells("Question").Style.BackColor = Nothing
                     Else
@@ -865,17 +865,17 @@ Public Class frmMain
                     End If
 
                     'Om rätt svar efter felsvar ( = Answer är ifyllt) så ger den gul bakgrund
-                    If dtTestResult.Rows(myDataRowIndex)("Answer") <> "" Then dgvTestResult.Rows(myDataRowIndex).Cells("Question").Style.BackColor = Color.Yellow
+                    If dgvTestResult.Rows(myDataRowIndex).DataBoundItem("Answer") <> "" Then dgvTestResult.Rows(myDataRowIndex).Cells("Question").Style.BackColor = Color.Yellow
                 End If
 
                 'Färgsätter Answer snyggt med RoyalBlue om den inte är tom
-                If dtTestResult.Rows(myDataRowIndex)("Answer") <> "" Then
+                If dgvTestResult.Rows(myDataRowIndex).DataBoundItem("Answer") <> "" Then
                     dgvTestResult.Rows(myDataRowIndex).Cells("Answer").Style.ForeColor = Color.RoyalBlue
                     dgvTestResult.Rows(myDataRowIndex).Cells("Answer").Style.BackColor = Nothing
                 End If
 
                 'Färgsätter CorrectAnswers snyggt med RoyalBlue om den inte är tom
-                If dtTestResult.Rows(myDataRowIndex)("CorrectAnswers") <> "" Then
+                If dgvTestResult.Rows(myDataRowIndex).DataBoundItem("CorrectAnswers") <> "" Then
                     dgvTestResult.Rows(myDataRowIndex).Cells("CorrectAnswers").Style.ForeColor = Color.RoyalBlue
                     dgvTestResult.Rows(myDataRowIndex).Cells("CorrectAnswers").Style.BackColor = Nothing
                 Else
@@ -925,24 +925,24 @@ Public Class frmMain
 
             'Jämför det nya svaret med svarsbanken
             If FoundAnswer = True Then
-                dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("Answer") = myText
+                dtTestResult.Rows(myTestCounter - 1)("Answer") = myText
 
                 ' Scoring depends on how many wrong answers came before the right one: none gives
                 ' 1 point and counts as Correct, one gives 0.5, two give 0.25, and three give
                 ' nothing. For example, 6 first-try, 2 second-try, 1 third-try and 1 failed
                 ' question give 6 + 1 + 0.25 = 7.25.
-                If dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer1") = "" And dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer2") = "" And dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer3") = "" Then
+                If dtTestResult.Rows(myTestCounter - 1)("WrongAnswer1") = "" And dtTestResult.Rows(myTestCounter - 1)("WrongAnswer2") = "" And dtTestResult.Rows(myTestCounter - 1)("WrongAnswer3") = "" Then
                     'Det var rätt, och inga felsvar registrerades tidigare = korrekt svarat
                     myScoreCorrectA += 1
                     myTotalScore += 1
                 End If
 
-                If dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer1") <> "" And dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer2") = "" And dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer3") = "" Then
+                If dtTestResult.Rows(myTestCounter - 1)("WrongAnswer1") <> "" And dtTestResult.Rows(myTestCounter - 1)("WrongAnswer2") = "" And dtTestResult.Rows(myTestCounter - 1)("WrongAnswer3") = "" Then
                     'Om det var rätt, men WA1 innehöll ett fel svar = WA1
                     myTotalScore += 0.5
                 End If
 
-                If dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer1") <> "" And dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer2") <> "" And dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer3") = "" Then
+                If dtTestResult.Rows(myTestCounter - 1)("WrongAnswer1") <> "" And dtTestResult.Rows(myTestCounter - 1)("WrongAnswer2") <> "" And dtTestResult.Rows(myTestCounter - 1)("WrongAnswer3") = "" Then
                     'Om det var rätt, men WA1 innehöll ett fel svar och WA2 innehöll ett fel svar = WA2
                     myTotalScore += 0.25
                 End If
@@ -953,20 +953,20 @@ Public Class frmMain
             Else
                 ' Wrong answers fill WA1, then WA2, then WA3. The third one reveals the correct
                 ' answers and moves on.
-                If dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer1") = "" Then
-                    dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer1") = myText
+                If dtTestResult.Rows(myTestCounter - 1)("WrongAnswer1") = "" Then
+                    dtTestResult.Rows(myTestCounter - 1)("WrongAnswer1") = myText
                     myYesNo = 1
                     myScoreWA1 += 1
-                ElseIf dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer2") = "" Then
-                    dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer2") = myText
+                ElseIf dtTestResult.Rows(myTestCounter - 1)("WrongAnswer2") = "" Then
+                    dtTestResult.Rows(myTestCounter - 1)("WrongAnswer2") = myText
                     myYesNo = 2
                     myScoreWA2 += 1
                 Else
-                    dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer3") = myText
+                    dtTestResult.Rows(myTestCounter - 1)("WrongAnswer3") = myText
                     myYesNo = 0
                     myScoreWA3 += 1
 
-                    dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("CorrectAnswers") = "" & dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("HiddenCorrectAnswers")
+                    dtTestResult.Rows(myTestCounter - 1)("CorrectAnswers") = "" & dtTestResult.Rows(myTestCounter - 1)("HiddenCorrectAnswers")
 
                     myScoreTotallyWrong += 1
                     If myTestCounter <> myTestNumberOfQuestions Then NextQuestion()
@@ -1002,7 +1002,7 @@ Public Class frmMain
         'Kollar om alla frågor är avklarade
         If myTestCounter = myTestNumberOfQuestions Then
             'Om senaste svaret är korrekt eller alla svarsalternativ är fyllda, då kan man spela in allt och välkomna till statistikpartyt
-            If dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("Answer") <> "" Or (dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer1") <> "" And dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer2") <> "" And dtTestResult.Rows(dgvTestResult.Rows(myTestCounter - 1).DataBoundItem("Index") - 1)("WrongAnswer3") <> "") Then
+            If dtTestResult.Rows(myTestCounter - 1)("Answer") <> "" Or (dtTestResult.Rows(myTestCounter - 1)("WrongAnswer1") <> "" And dtTestResult.Rows(myTestCounter - 1)("WrongAnswer2") <> "" And dtTestResult.Rows(myTestCounter - 1)("WrongAnswer3") <> "") Then
                 tbxAnswer.ReadOnly = True
                 Timer1.Stop()
                 btnStartNewTest.Enabled = True

@@ -140,6 +140,13 @@ Public Class FrmMainTests
             Assert.Equal({"Q", "R", "S", "Ko"}, {Result(myForm, 3, "WrongAnswer1"), Result(myForm, 3, "WrongAnswer2"), Result(myForm, 3, "WrongAnswer3"), Result(myForm, 3, "CorrectAnswers")})
             Assert.Equal({"Correct: 1", "WA1: 3", "WA2: 2", "WA3: 1", "Score: " & Format(1.75, "0.00")},
                          {myForm.lblScoreCorrectA.Text, myForm.lblScoreWA1.Text, myForm.lblScoreWA2.Text, myForm.lblScoreWA3.Text, myForm.lblTestTotalScore.Text})
+
+            'With the result grid sorted by question, the answers still go to the question asked
+            StartTest(myForm, "3")
+            Answer(myForm, "hund")
+            myForm.dgvTestResult.Sort(myForm.dgvTestResult.Columns("Question"), System.ComponentModel.ListSortDirection.Ascending)
+            Answer(myForm, "x", "katt")
+            Assert.Equal({"Cat", "Katt", "X"}, {Result(myForm, 0, "Question"), Result(myForm, 0, "Answer"), Result(myForm, 0, "WrongAnswer1")})
         End Using
     End Sub
 

@@ -1019,6 +1019,12 @@ Public Class frmMain
                     Dim myMessageAnswer As Windows.Forms.DialogResult
                     Dim myReversed As String = ""
 
+                    ' The sheet's statistics could not be read when it was chosen.
+                    If IsNothing(dtStatFile) Then
+                        MsgBox("Test ready, but statistics for the test is NOT saved due to an error.", vbExclamation)
+                        Exit Sub
+                    End If
+
                     'Lägger in resultatet av testet i dtStatListOfTests
                     myDataRow = dtStatListOfTests.NewRow
                     If dtStatListOfTests.Rows.Count > 0 Then

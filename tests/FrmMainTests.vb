@@ -193,6 +193,14 @@ Public Class FrmMainTests
             myForm.ddlTests.SelectedIndex = 1
             Assert.Equal(2, myForm.dgvStatListOfTests.Rows.Count)
         End Using
+
+        'Statistics that could not be read: the test finishes without saving
+        File.WriteAllText("Statistics Animals.ods", "damaged")
+        Using myWatcher As New ModalWatcher, myForm As frmMain = ShowMain()
+            StartTest(myForm, "1", myName:="Bo")
+            Answer(myForm, "hund")
+            Assert.Equal("Test ready, but statistics for the test is NOT saved due to an error.", myWatcher.Texts.Last)
+        End Using
     End Sub
 
     <Fact>

@@ -897,7 +897,7 @@ Public Class frmMain
 
 
         'Chr(13) är lika med Enter
-        If (Asc(e.KeyChar) = 13 Or Asc(e.KeyChar) = 13 Or Asc(e.KeyChar) = 13) And myTestCounter > 0 And tbxAnswer.ReadOnly = False Then
+        If e.KeyChar = ControlChars.Cr And myTestCounter > 0 And tbxAnswer.ReadOnly = False Then
 
             'Tar den sista icke-tomma raden och gör texten till Propercase
             ' Split at LF: Mono's TextBox ends lines with LF alone, Windows' with CR LF.

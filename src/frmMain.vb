@@ -739,7 +739,7 @@ Public Class frmMain
         End If
 
         'Visar frågan i datagridviewern
-        UpdataTestResultDGV()
+        UpdateTestResultDGV()
         'Visar frågenumret
         UpdateTestProgress()
 
@@ -752,7 +752,7 @@ Public Class frmMain
         btnNextQuestion.Enabled = currentBtnNextQuestionStatus
         btnNextQuestion.Refresh()
 
-        dgvTabellen_Sorted("", New EventArgs)
+        dgvTestResult_Sorted("", New EventArgs)
 
         GLOBAL_Codefactor_AutoResize_DGV(dgvTestResult)
     End Sub
@@ -835,22 +835,22 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub UpdataTestResultDGV()
+    Private Sub UpdateTestResultDGV()
     End Sub
 
-    Private Sub dgvTabellen_CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgvTestResult.CellMouseClick
+    Private Sub dgvTestResult_CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles dgvTestResult.CellMouseClick
         If e.RowIndex < 0 Then Exit Sub
-        dgvTabellen_EnAnnanRadValdes()
+        dgvTestResult_EnAnnanRadValdes()
     End Sub
 
-    Private Sub dgvUppdrag_KeyUp(sender As Object, e As KeyEventArgs) Handles dgvTestResult.KeyUp
-        If e.KeyCode = Keys.Down Or e.KeyCode = Keys.Up Then dgvTabellen_EnAnnanRadValdes()
+    Private Sub dgvTestResult_KeyUp(sender As Object, e As KeyEventArgs) Handles dgvTestResult.KeyUp
+        If e.KeyCode = Keys.Down Or e.KeyCode = Keys.Up Then dgvTestResult_EnAnnanRadValdes()
     End Sub
 
-    Private Sub dgvTabellen_EnAnnanRadValdes()
+    Private Sub dgvTestResult_EnAnnanRadValdes()
     End Sub
 
-    Private Sub dgvTabellen_Sorted(sender As Object, e As EventArgs) Handles dgvTestResult.Sorted
+    Private Sub dgvTestResult_Sorted(sender As Object, e As EventArgs) Handles dgvTestResult.Sorted
         If dgvTestResult.Rows.Count > 0 Then
             For myDataRowIndex As Integer = 0 To dgvTestResult.Rows.Count - 1
                 'Ändrar bakgrundsfärg på Question efter hur frågan besvarades
@@ -982,7 +982,7 @@ Public Class frmMain
 
             End If
 
-            dgvTabellen_Sorted("", e)
+            dgvTestResult_Sorted("", e)
             GLOBAL_Codefactor_AutoResize_DGV(dgvTestResult)
 
             'Kollar om hela testet är färdigsvarat
@@ -1101,7 +1101,7 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub Hejsan(sender As Object, e As EventArgs) Handles TabControl1.SelectedIndexChanged
+    Private Sub TabControl1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControl1.SelectedIndexChanged
         GLOBAL_Codefactor_AutoResize_DGV(dgvStatListOfTests)
     End Sub
 
@@ -1127,7 +1127,7 @@ Public Class frmMain
     ''' <summary>
     ''' A name is needed only when the test is saved to the statistics.
     ''' </summary>
-    Private Sub cbxAttTestToStatistics_CheckedChanged(sender As Object, e As EventArgs) Handles cbxAddTestToStatistics.CheckedChanged
+    Private Sub cbxAddTestToStatistics_CheckedChanged(sender As Object, e As EventArgs) Handles cbxAddTestToStatistics.CheckedChanged
         tbxYourName.Enabled = cbxAddTestToStatistics.Checked
     End Sub
 

@@ -304,8 +304,8 @@ Public Class frmMain
             dtSheetNames = New DataTable
             dtSheetNames.Columns.Add(New DataColumn("SheetName", Type.GetType("System.String")))
 
-            For myColumnIndex As Integer = 0 To dsSOURCE.Tables.Count - 1
-                dtSheetNames.Rows.Add(New Object() {dsSOURCE.Tables(myColumnIndex).TableName})
+            For myTableIndex As Integer = 0 To dsSOURCE.Tables.Count - 1
+                dtSheetNames.Rows.Add(New Object() {dsSOURCE.Tables(myTableIndex).TableName})
             Next
 
             If myDebugMode Then
@@ -320,10 +320,10 @@ Public Class frmMain
 
             'Databind till ddlTests
             myNewTable.Clear()
-            For myColumnIndex As Integer = 0 To dtSheetNames.Rows.Count - 1
+            For myRowIndex As Integer = 0 To dtSheetNames.Rows.Count - 1
                 ' Keys are 1-based positions as strings, "1".."n". The selection handler turns
                 ' them back into a dsSOURCE table index with Key - 1.
-                myNewTable.Add(CStr(myColumnIndex + 1), dtSheetNames.Rows(myColumnIndex)(0).ToString)
+                myNewTable.Add(CStr(myRowIndex + 1), dtSheetNames.Rows(myRowIndex)(0).ToString)
             Next
 
             ddlTests.DataSource = New System.Windows.Forms.BindingSource(myNewTable, Nothing)
@@ -892,7 +892,7 @@ Public Class frmMain
 
     Private Sub tbxAnswer_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tbxAnswer.KeyPress
         Dim myText As String = ""
-        Dim myYesNo As Integer = 0
+        Dim myClueLength As Integer = 0
         Dim FoundAnswer As Boolean = False
 
 
@@ -955,15 +955,15 @@ Public Class frmMain
                 ' answers and moves on.
                 If dtTestResult.Rows(myTestCounter - 1)("WrongAnswer1") = "" Then
                     dtTestResult.Rows(myTestCounter - 1)("WrongAnswer1") = myText
-                    myYesNo = 1
+                    myClueLength = 1
                     myScoreWA1 += 1
                 ElseIf dtTestResult.Rows(myTestCounter - 1)("WrongAnswer2") = "" Then
                     dtTestResult.Rows(myTestCounter - 1)("WrongAnswer2") = myText
-                    myYesNo = 2
+                    myClueLength = 2
                     myScoreWA2 += 1
                 Else
                     dtTestResult.Rows(myTestCounter - 1)("WrongAnswer3") = myText
-                    myYesNo = 0
+                    myClueLength = 0
                     myScoreWA3 += 1
 
                     dtTestResult.Rows(myTestCounter - 1)("CorrectAnswers") = "" & dtTestResult.Rows(myTestCounter - 1)("HiddenCorrectAnswers")
@@ -972,12 +972,12 @@ Public Class frmMain
                     If myTestCounter <> myTestNumberOfQuestions Then NextQuestion()
                 End If
 
-                If myYesNo = 0 Or cbxDisplayClues.Checked = False Then
+                If myClueLength = 0 Or cbxDisplayClues.Checked = False Then
                     lblAnswerHint.Text = ""
                 Else
-                    ' The clue shows the first myYesNo characters of the joined answer. For "Hund,
-                    ' Vovve" that is "H" after the first wrong answer and "Hu" after the second.
-                    lblAnswerHint.Text = "Clue: " & Microsoft.VisualBasic.Left(myItemA, myYesNo)
+                    ' The clue shows the first myClueLength characters of the joined answer. For
+                    ' "Hund, Vovve" that is "H" after the first wrong answer and "Hu" after the second.
+                    lblAnswerHint.Text = "Clue: " & Microsoft.VisualBasic.Left(myItemA, myClueLength)
                 End If
 
             End If

@@ -208,7 +208,6 @@ Public Class frmMain
     Private Sub UpdateStatistics()
         'Uppdaterar visuella statistikfönstret
         Dim i As Integer = 0
-        dtStatListOfTests = New DataTable
         bsStatListOfTests = New BindingSource
         dtStatListOfTests = dtStatFile.Copy
 
@@ -1007,7 +1006,6 @@ Public Class frmMain
                 Timer1.Stop()
                 btnStartNewTest.Enabled = True
                 gbxOptions.Enabled = True
-                tbxAnswer.ReadOnly = True
                 btnCancelTest.Visible = False
                 btnNextQuestion.Visible = False
                 lblTestProgress.Text = "Test completed   "
@@ -1028,7 +1026,7 @@ Public Class frmMain
                     'Lägger in resultatet av testet i dtStatListOfTests
                     myDataRow = dtStatListOfTests.NewRow
                     If dtStatListOfTests.Rows.Count > 0 Then
-                        If IsDBNull(CInt(dtStatListOfTests.Rows(dtStatListOfTests.Rows.Count - 1)("ID:"))) Then
+                        If IsDBNull(dtStatListOfTests.Rows(dtStatListOfTests.Rows.Count - 1)("ID:")) Then
                             myDataRow("ID:") = "1"
                         Else
                             ' The new ID is the last row's ID plus one, e.g. 41 becomes "42", so
